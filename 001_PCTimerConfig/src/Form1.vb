@@ -187,9 +187,8 @@ Public Class Form1
         If EndType = 3 Then : EndTypeCB.Text = "休止状態"
         End If
 
-        ' The WMI locator is created late-bound from its CLSID and cast to SWbemLocator.
-        Dim tika2 = Marshal.GetTypeFromCLSID(New Guid("76A64158-CB41-11D1-8B02-00600806D9B6"))
-        Dim tika = CType(Activator.CreateInstance(tika2), WbemScripting.SWbemLocator)
+        ' The WMI locator is created late-bound from its ProgID and cast to SWbemLocator.
+        Dim tika = CType(CreateObject("WbemScripting.SWbemLocator"), WbemScripting.SWbemLocator)
         Dim cimv2 As WbemScripting.SWbemServices = tika.ConnectServer(".")
         Dim Users = cimv2.ExecQuery("Select * From Win32_UserAccount")
         Dim User As Object
@@ -498,8 +497,7 @@ Public Class Form1
         ' UserCLB is sorted, so added accounts fall into alphabetical order among the others.
         If CanAllUser.Checked Then
             MsgBox("お使いのPCで無効に設定されているユーザーや、システムユーザーが含まれます。", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "PCTimer - 情報")
-            Dim tika2 = Marshal.GetTypeFromCLSID(New Guid("76A64158-CB41-11D1-8B02-00600806D9B6"))
-            Dim tika = CType(Activator.CreateInstance(tika2), WbemScripting.SWbemLocator)
+            Dim tika = CType(CreateObject("WbemScripting.SWbemLocator"), WbemScripting.SWbemLocator)
             Dim cimv2 As WbemScripting.SWbemServices = tika.ConnectServer(".")
             Dim Users = cimv2.ExecQuery("Select * From Win32_UserAccount")
             For Each User In Users
