@@ -1,0 +1,25 @@
+''' <summary>
+''' The administrator's tool's jobs (C1-C11 of the job list) and the rules they rest on, through
+''' its own Form1.
+''' </summary>
+Public Class ConfigTests
+    Inherits ConfTest
+
+    <Fact>
+    Sub C4_LoadShowsSystemConfTheRegistrationAndTheAccounts()
+        WriteConf("[TimerMain]", "UseSecond=7500", "EndType=1", "Pos=2", "[User]", "TimerUsers=nobody+root+",
+                  "[CanUseTime]", "CanUseHs=20", "CanUseMs=30", "CanUseHe=22", "CanUseMe=15")
+        SetRunValue(Nothing)
+        Using f As New PCTimerConfig.Form1
+            f.Show()
+            Assert.Equal("現在、PCTimerは無効です。", f.LabelNow.Text)
+            Assert.Equal({2D, 5D, 20D, 30D, 22D, 15D}, {f.UseTimeH.Value, f.UseTimeM.Value, f.ZoneHs.Value, f.ZoneMs.Value, f.ZoneHe.Value, f.ZoneMe.Value})
+            Assert.True(f.YesTimeZoneR.Checked And f.CanEZone.Checked)
+            Assert.Equal("ログオフ", f.EndTypeCB.Text)
+            Assert.Equal("左下", f.PosCBox.Text)
+            Assert.Equal({"nobody", "root"}, f.UserCLB.CheckedItems.Cast(Of String))
+            Assert.Contains("daemon", f.UserCLB.Items.Cast(Of String))
+        End Using
+    End Sub
+
+End Class
