@@ -22,4 +22,32 @@ Public Class ConfigTests
         End Using
     End Sub
 
+    <Fact>
+    Sub C2_ExitEndsTheRunningTimerAfterYesOnly()
+        WriteConf("[TimerMain]", "UseSecond=7200", "[User]", "TimerUsers=root+")
+        Dim timer = StartTimer()
+        Answer("No")
+        Dim tool = Start("PCTimerConfig", "/exit")
+        Assert.True(tool.WaitForExit(30000))
+        Assert.Equal(0, tool.ExitCode)
+        Assert.False(timer.HasExited)
+        Answer("Yes")
+        tool = Start("PCTimerConfig", "/exit")
+        Assert.True(tool.WaitForExit(30000))
+        Assert.Equal(0, tool.ExitCode)
+        Assert.True(timer.WaitForExit(5000))
+    End Sub
+
+    <Fact>
+    Sub C3_UnrockUnregistersEndsTheTimerThenOpensTheTool()
+        WriteConf("[TimerMain]", "UseSecond=7200", "[User]", "TimerUsers=root+")
+        SetRunValue(BinDir & "\PCTimer.exe")
+        Dim timer = StartTimer()
+        Answer("Yes", "OK")
+        Start("PCTimerConfig", "/unrock")
+        Assert.True(WindowOpens("PCTimer")) ' the first page's tab
+        Assert.True(timer.WaitForExit(5000))
+        Assert.Null(RunValue())
+    End Sub
+
 End Class

@@ -13,7 +13,7 @@ Public MustInherit Class ConfTest
     Protected Const ConfFile As String = "/.PCTimerSystem/system.conf"
     Protected Const RunKey As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
     Private ReadOnly FoundConf As String = If(File.Exists(ConfFile), File.ReadAllText(ConfFile), Nothing)
-    Private ReadOnly FoundRun As Object = Registry.LocalMachine.CreateSubKey(RunKey).GetValue("PCTimerStartUp")
+    Private ReadOnly FoundRun As Object = RunValue()
     Private ReadOnly Helpers As New List(Of Process)
 
     ''' <summary>Writes system.conf: the read test, then the given lines.</summary>
@@ -26,14 +26,18 @@ Public MustInherit Class ConfTest
         Return PCTimer.Profile.GetPrivateProfileInt(section, key, -99, ConfFile)
     End Function
 
-    Protected Function RunValue() As Object
-        Return Registry.LocalMachine.CreateSubKey(RunKey).GetValue("PCTimerStartUp")
+    ''' <summary>The PCTimerStartUp Run value. Each call opens and closes the key, so that Mono reads
+    ''' again what another process wrote.</summary>
+    Protected Shared Function RunValue() As Object
+        Using key = Registry.LocalMachine.CreateSubKey(RunKey)
+            Return key.GetValue("PCTimerStartUp")
+        End Using
     End Function
 
-    Protected Sub SetRunValue(ByVal value As String)
-        With Registry.LocalMachine.CreateSubKey(RunKey)
-            If value Is Nothing Then .DeleteValue("PCTimerStartUp", False) Else .SetValue("PCTimerStartUp", value)
-        End With
+    Protected Shared Sub SetRunValue(ByVal value As String)
+        Using key = Registry.LocalMachine.CreateSubKey(RunKey)
+            If value Is Nothing Then key.DeleteValue("PCTimerStartUp", False) Else key.SetValue("PCTimerStartUp", value)
+        End Using
     End Sub
 
     ''' <summary>Clicks the named buttons of the windows that open next, one after another.</summary>
@@ -41,6 +45,40 @@ Public MustInherit Class ConfTest
         Dim script = String.Join("; ", buttons.Select(Function(b) "w=$(timeout 30 xdotool search --sync --onlyvisible --name '^" & b & "$' | head -1); xdotool mousemove --window $w 5 5 click 1; sleep 1"))
         Helpers.Add(Process.Start(New ProcessStartInfo("sh", "-c """ & script & """") With {.UseShellExecute = False}))
         Return Helpers.Last
+    End Function
+
+    Protected Shared ReadOnly BinDir As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "bin"))
+
+    ''' <summary>
+    ''' Starts a program the README's way from bin/: the timer through the runtime named PCTimer,
+    ''' with stubs/ on the PATH, the tool through mono.
+    ''' </summary>
+    Protected Function Start(ByVal program As String, Optional ByVal args As String = "") As Process
+        Dim si As New ProcessStartInfo(If(program = "PCTimer", BinDir & "/PCTimer", "mono"), program & ".exe " & args) With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = BinDir}
+        si.EnvironmentVariables("PATH") = BinDir & "/../stubs:" & si.EnvironmentVariables("PATH")
+        Helpers.Add(Process.Start(si))
+        Return Helpers.Last
+    End Function
+
+    ''' <summary>Starts the timer and waits until it has written its process id.</summary>
+    Protected Function StartTimer() As Process
+        Dim timer = Start("PCTimer")
+        For i = 1 To 100
+            If ReadConf("NowData", "NowProcessID") = timer.Id Then Return timer
+            Threading.Thread.Sleep(200)
+        Next
+        Throw New TimeoutException("the timer did not start")
+    End Function
+
+    ''' <summary>
+    ''' Whether a window of that name opens within 30 seconds. xdotool matches only names in ASCII
+    ''' here, since Mono writes the old window name property in Latin-1.
+    ''' </summary>
+    Protected Shared Function WindowOpens(ByVal name As String) As Boolean
+        Dim search = Process.Start(New ProcessStartInfo("timeout", "30 xdotool search --sync --onlyvisible --name ^" & name & "$") With {.UseShellExecute = False})
+        search.WaitForExit()
+        Return search.ExitCode = 0
     End Function
 
     ''' <summary>Calls a handler or other member of a form, private ones included.</summary>

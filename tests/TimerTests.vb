@@ -16,4 +16,16 @@ Public Class TimerTests
         End Using
     End Sub
 
+    <Fact>
+    Sub T7_AtZeroTheTimeIsSavedAndShutdownRunsAgainAndAgain()
+        WriteConf("[TimerMain]", "UseSecond=7200", "EndType=1", "[User]", "TimerUsers=root+", "[NowData]", "LastUseTime=2")
+        Dim timer = Start("PCTimer")
+        For Each i In {1, 2}
+            Dim line = timer.StandardOutput.ReadLineAsync()
+            Assert.True(line.Wait(30000))
+            Assert.Equal("shutdown.exe /l", line.Result)
+        Next
+        Assert.Equal(0, ReadConf("NowData", "LastUseTime"))
+    End Sub
+
 End Class
