@@ -47,7 +47,21 @@ Public Class ConfigTests
         Start("PCTimerConfig", "/unrock")
         Assert.True(WindowOpens("PCTimer")) ' the first page's tab
         Assert.True(timer.WaitForExit(5000))
+        Threading.Thread.Sleep(4000)
         Assert.Null(RunValue())
+    End Sub
+
+    <Fact>
+    Sub C10_HelpLinkAndHelpButtonShowTheMessageWhenTheFileCannotOpen()
+        WriteConf("[TimerMain]", "UseSecond=7200")
+        Using f As New PCTimerConfig.Form1
+            f.Show()
+            Dim clicks = Answer("OK", "OK")
+            Invoke(f, "LinkLabel1_LinkClicked", Nothing, Nothing)
+            Invoke(f, "Form1_HelpButtonClicked", Nothing, Nothing)
+            Assert.True(clicks.WaitForExit(30000))
+            Assert.Equal(0, clicks.ExitCode)
+        End Using
     End Sub
 
 End Class

@@ -27,7 +27,7 @@ Public MustInherit Class ConfTest
     End Function
 
     ''' <summary>The PCTimerStartUp Run value. Each call opens and closes the key, so that Mono reads
-    ''' again what another process wrote.</summary>
+    ''' again what another process wrote; Mono writes a change out within 3 seconds.</summary>
     Protected Shared Function RunValue() As Object
         Using key = Registry.LocalMachine.CreateSubKey(RunKey)
             Return key.GetValue("PCTimerStartUp")
@@ -37,6 +37,7 @@ Public MustInherit Class ConfTest
     Protected Shared Sub SetRunValue(ByVal value As String)
         Using key = Registry.LocalMachine.CreateSubKey(RunKey)
             If value Is Nothing Then key.DeleteValue("PCTimerStartUp", False) Else key.SetValue("PCTimerStartUp", value)
+            key.Flush()
         End Using
     End Sub
 

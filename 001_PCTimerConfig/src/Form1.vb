@@ -575,7 +575,7 @@ Public Class Form1
     Private Sub Form1_HelpButtonClicked(sender As Object, e As CancelEventArgs) Handles MyBase.HelpButtonClicked
         Try
             Process.Start(Application.StartupPath + "\PCTimerHelp.chm")
-        Catch ex As System.IO.FileNotFoundException
+        Catch ex As System.ComponentModel.Win32Exception
             MsgBox("ヘルプファイルが見つかりません。再インストールして下さい。", MsgBoxStyle.Critical, "PCTimer - エラー")
         End Try
     End Sub
@@ -583,7 +583,7 @@ Public Class Form1
     Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Try
             Process.Start(Application.StartupPath + "\PCTimerHelp.chm")
-        Catch ex As System.IO.FileNotFoundException
+        Catch ex As System.ComponentModel.Win32Exception
             MsgBox("ヘルプファイルが見つかりません。再インストールして下さい。", MsgBoxStyle.Critical, "PCTimer - エラー")
         End Try
     End Sub
