@@ -10,5 +10,5 @@ dotnet build tests/Tests.vbproj
 [ -f /.PCTimerSystem/system.conf ] || { mkdir -p /.PCTimerSystem && cp system.conf /.PCTimerSystem/; }
 if [ "$1" = test ]; then
   cd tests/bin
-  MONO_IOMAP=all xvfb-run -a -s "-ac -screen 0 1024x768x24" mono xunit.console.exe Tests.dll -noshadow
+  MONO_IOMAP=all MONO_PATH="$PWD" LD_LIBRARY_PATH="$PWD" xvfb-run -a -s "-ac -screen 0 1024x768x24" mono xunit.console.exe Tests.dll -noshadow
 fi

@@ -59,8 +59,7 @@ Public Class ConfigTests
             Dim clicks = Answer("OK", "OK")
             Invoke(f, "LinkLabel1_LinkClicked", Nothing, Nothing)
             Invoke(f, "Form1_HelpButtonClicked", Nothing, Nothing)
-            Assert.True(clicks.WaitForExit(30000))
-            Assert.Equal(0, clicks.ExitCode)
+            Assert.True(Clicked(clicks))
         End Using
     End Sub
 

@@ -43,7 +43,7 @@ Public MustInherit Class ConfTest
 
     ''' <summary>Clicks the named buttons of the windows that open next, one after another.</summary>
     Protected Function Answer(ParamArray buttons() As String) As Process
-        Dim script = String.Join("; ", buttons.Select(Function(b) "w=$(timeout 30 xdotool search --sync --onlyvisible --name '^" & b & "$' | head -1); xdotool mousemove --window $w 5 5 click 1; sleep 1"))
+        Dim script = String.Join(" && ", buttons.Select(Function(b) "w=$(timeout 30 xdotool search --sync --onlyvisible --name '^" & b & "$' | head -1) && [ -n ""$w"" ] && xdotool mousemove --window $w 5 5 click 1 && sleep 1"))
         Helpers.Add(Process.Start(New ProcessStartInfo("sh", "-c """ & script & """") With {.UseShellExecute = False}))
         Return Helpers.Last
     End Function
@@ -54,8 +54,10 @@ Public MustInherit Class ConfTest
     ''' Starts a program the README's way from bin/: the timer through the runtime named PCTimer,
     ''' with stubs/ on the PATH, the tool through mono.
     ''' </summary>
-    Protected Function Start(ByVal program As String, Optional ByVal args As String = "") As Process
-        Dim si As New ProcessStartInfo(If(program = "PCTimer", BinDir & "/PCTimer", "mono"), program & ".exe " & args) With {
+    Protected Function Start(ByVal program As String, Optional ByVal args As String = "", Optional ByVal asNobody As Boolean = False) As Process
+        Dim command = If(program = "PCTimer", BinDir & "/PCTimer ", "mono ") & program & ".exe " & args
+        If asNobody Then command = "runuser -u nobody -- " & command
+        Dim si As New ProcessStartInfo(command.Split(" "c)(0), command.Substring(command.IndexOf(" "c) + 1)) With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = BinDir}
         si.EnvironmentVariables("PATH") = BinDir & "/../stubs:" & si.EnvironmentVariables("PATH")
         Helpers.Add(Process.Start(si))
@@ -80,6 +82,18 @@ Public MustInherit Class ConfTest
         Dim search = Process.Start(New ProcessStartInfo("timeout", "30 xdotool search --sync --onlyvisible --name ^" & name & "$") With {.UseShellExecute = False})
         search.WaitForExit()
         Return search.ExitCode = 0
+    End Function
+
+    ''' <summary>Whether a process runs whose command line matches.</summary>
+    Protected Shared Function Running(ByVal pattern As String) As Boolean
+        Dim pgrep = Process.Start(New ProcessStartInfo("pgrep", "-f """ & pattern & """") With {.UseShellExecute = False})
+        pgrep.WaitForExit()
+        Return pgrep.ExitCode = 0
+    End Function
+
+    ''' <summary>Whether Answer found and clicked all its buttons.</summary>
+    Protected Shared Function Clicked(ByVal answer As Process) As Boolean
+        Return answer.WaitForExit(60000) AndAlso answer.ExitCode = 0
     End Function
 
     ''' <summary>Calls a handler or other member of a form, private ones included.</summary>
