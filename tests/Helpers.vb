@@ -41,11 +41,25 @@ Public MustInherit Class ConfTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A shell function that waits up to 30 seconds for a visible window whose name matches, and
+    ''' sets w to it. xdotool is called again each time, since one search ends with an X error when
+    ''' a window closes under it. xdotool matches only names in ASCII here, since Mono writes the old
+    ''' window name property in Latin-1.
+    ''' </summary>
+    Private Const FindWindow As String = "find() { for i in $(seq 150); do w=$(xdotool search --onlyvisible --name ""^$1\$"" 2>/dev/null | head -1); [ -n ""$w"" ] && return; sleep 0.2; done; return 1; }" & vbLf
+
+    Private Function RunScript(ByVal script As String) As Process
+        Dim sh = Process.Start(New ProcessStartInfo("sh") With {.UseShellExecute = False, .RedirectStandardInput = True})
+        sh.StandardInput.Write(FindWindow & script & vbLf)
+        sh.StandardInput.Close()
+        Helpers.Add(sh)
+        Return sh
+    End Function
+
     ''' <summary>Clicks the named buttons of the windows that open next, one after another.</summary>
     Protected Function Answer(ParamArray buttons() As String) As Process
-        Dim script = String.Join(" && ", buttons.Select(Function(b) "w=$(timeout 30 xdotool search --sync --onlyvisible --name '^" & b & "$' | head -1) && [ -n ""$w"" ] && xdotool mousemove --window $w 5 5 click 1 && sleep 1"))
-        Helpers.Add(Process.Start(New ProcessStartInfo("sh", "-c """ & script & """") With {.UseShellExecute = False}))
-        Return Helpers.Last
+        Return RunScript(String.Join(" && ", buttons.Select(Function(b) "find '" & b & "' && xdotool mousemove --window $w 5 5 click 1 && sleep 1")))
     End Function
 
     Protected Shared ReadOnly BinDir As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "bin"))
@@ -74,12 +88,9 @@ Public MustInherit Class ConfTest
         Throw New TimeoutException("the timer did not start")
     End Function
 
-    ''' <summary>
-    ''' Whether a window of that name opens within 30 seconds. xdotool matches only names in ASCII
-    ''' here, since Mono writes the old window name property in Latin-1.
-    ''' </summary>
-    Protected Shared Function WindowOpens(ByVal name As String) As Boolean
-        Dim search = Process.Start(New ProcessStartInfo("timeout", "30 xdotool search --sync --onlyvisible --name ^" & name & "$") With {.UseShellExecute = False})
+    ''' <summary>Whether a window of that name opens within 30 seconds.</summary>
+    Protected Function WindowOpens(ByVal name As String) As Boolean
+        Dim search = RunScript("find '" & name & "'")
         search.WaitForExit()
         Return search.ExitCode = 0
     End Function
@@ -89,6 +100,18 @@ Public MustInherit Class ConfTest
         Dim pgrep = Process.Start(New ProcessStartInfo("pgrep", "-f """ & pattern & """") With {.UseShellExecute = False})
         pgrep.WaitForExit()
         Return pgrep.ExitCode = 0
+    End Function
+
+    ''' <summary>
+    ''' Writes system.conf (Nothing deletes it), starts a program, clicks OK on the message it shows
+    ''' and gives its exit code.
+    ''' </summary>
+    Protected Function ExitCodeAfterOK(ByVal conf As String, ByVal program As String, Optional ByVal args As String = "", Optional ByVal asNobody As Boolean = False) As Integer
+        If conf Is Nothing Then File.Delete(ConfFile) Else File.WriteAllText(ConfFile, conf)
+        Dim started = Start(program, args, asNobody)
+        Assert.True(Clicked(Answer("OK")))
+        Assert.True(started.WaitForExit(30000))
+        Return started.ExitCode
     End Function
 
     ''' <summary>Whether Answer found and clicked all its buttons.</summary>
@@ -102,6 +125,8 @@ Public MustInherit Class ConfTest
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' Mono sends the closed forms' windows away only when it next handles messages.
+        Application.DoEvents()
         For Each p In Helpers
             If Not p.HasExited Then p.Kill()
         Next

@@ -6,9 +6,9 @@ Imports System.IO
 Public Class TimerTests
     Inherits ConfTest
 
-    ''' <summary>Writes a system.conf for root with the given remaining time and shows Form1.</summary>
-    Private Function OpenTimer(ByVal lastUseTime As Integer, ParamArray more() As String) As PCTimer.Form1
-        WriteConf({"[TimerMain]", "UseSecond=7200", "[User]", "TimerUsers=root+", "[NowData]", "LastUseTime=" & lastUseTime}.Concat(more).ToArray)
+    ''' <summary>Writes a system.conf for root with the given lines, last in [NowData], and shows Form1.</summary>
+    Private Function OpenTimer(ParamArray more() As String) As PCTimer.Form1
+        WriteConf({"[TimerMain]", "UseSecond=7200", "[User]", "TimerUsers=root+", "[NowData]"}.Concat(more).ToArray)
         Dim f As New PCTimer.Form1
         f.Show()
         Return f
@@ -20,25 +20,15 @@ Public Class TimerTests
 
     <Fact>
     Sub T1_InfoShowsTheVersionDialogThenExits()
-        File.Delete(ConfFile)
-        Dim clicks = Answer("OK")
-        Dim timer = Start("PCTimer", "/info")
-        Assert.True(timer.WaitForExit(30000))
-        Assert.True(Clicked(clicks))
-        Assert.Equal(0, timer.ExitCode)
+        Assert.Equal(0, ExitCodeAfterOK(Nothing, "PCTimer", "/info"))
     End Sub
 
     <Fact>
     Sub T2_NoConfNoReadTestOrNoWriteGivesTheMessageAndExit1()
-        For Each conf In {Nothing, "[Test]" & vbLf & "ReadTest=0", "[Test]" & vbLf & "ReadTest=1"}
-            If conf Is Nothing Then File.Delete(ConfFile) Else File.WriteAllText(ConfFile, conf)
-            Dim clicks = Answer("OK")
-            ' The last file can be read by anyone but written only by root.
-            Dim timer = Start("PCTimer", asNobody:=conf IsNot Nothing AndAlso conf.EndsWith("1"))
-            Assert.True(timer.WaitForExit(30000))
-            Assert.True(Clicked(clicks))
-            Assert.Equal(1, timer.ExitCode)
-        Next
+        Assert.Equal(1, ExitCodeAfterOK(Nothing, "PCTimer"))
+        Assert.Equal(1, ExitCodeAfterOK("[Test]" & vbLf & "ReadTest=0", "PCTimer"))
+        ' This file can be read by anyone but written only by root.
+        Assert.Equal(1, ExitCodeAfterOK("[Test]" & vbLf & "ReadTest=1", "PCTimer", asNobody:=True))
     End Sub
 
     <Fact>
@@ -56,7 +46,7 @@ Public Class TimerTests
 
     <Fact>
     Sub T4_LoadTakesTheRemainingTimeTheEndTypeAndTheCorner()
-        Using f = OpenTimer(1800, "[TimerMain]", "EndType=3", "Pos=0")
+        Using f = OpenTimer("LastUseTime=1800", "[TimerMain]", "EndType=3", "Pos=0")
             Assert.Equal("00:30:00", f.sTimer.Text)
             Assert.Equal("Until it Hibernation:", f.Label1.Text)
             Assert.Equal(New Point(50, 50), f.Location)
@@ -66,7 +56,7 @@ Public Class TimerTests
 
     <Fact>
     Sub T5_EachSecondCountsDownAndAt300TheWarningShows()
-        Using f = OpenTimer(302)
+        Using f = OpenTimer("LastUseTime=302")
             Tick(f)
             Assert.Equal("00:05:01", f.sTimer.Text)
             Assert.Equal("あと0時間5分使用できます。", f.TaskIcon.Text)
@@ -79,7 +69,7 @@ Public Class TimerTests
 
     <Fact>
     Sub T6_ForbiddenHoursSaveTheTimeAndStartA60SecondGrace()
-        Using f = OpenTimer(1000, "[CanUseTime]", "CanUseHs=" & Now.Hour, "CanUseMs=0")
+        Using f = OpenTimer("LastUseTime=1000", "[CanUseTime]", "CanUseHs=" & Now.Hour, "CanUseMs=0")
             Tick(f)
             Assert.Equal(999, ReadConf("NowData", "LastUseTime"))
             Assert.Equal(ToolTipIcon.Error, f.TaskIcon.BalloonTipIcon)
@@ -102,7 +92,7 @@ Public Class TimerTests
 
     <Fact>
     Sub T8_TrayClickAndMenu()
-        Using f = OpenTimer(1000)
+        Using f = OpenTimer("LastUseTime=1000")
             Dim left As New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)
             Invoke(f, "NotifyIcon_Click", f.TaskIcon, left)
             Assert.False(f.Visible)
@@ -135,7 +125,7 @@ Public Class TimerTests
 
     <Fact>
     Sub T9_AUserCloseIsRefusedATaskManagerCloseSavesAndTells()
-        Using f = OpenTimer(1000)
+        Using f = OpenTimer("LastUseTime=1000")
             Tick(f)
             Dim closing As New FormClosingEventArgs(CloseReason.UserClosing, False)
             Invoke(f, "ExitMain", f, closing)
@@ -148,6 +138,50 @@ Public Class TimerTests
             Assert.True(Clicked(clicks))
             Assert.Equal(999, ReadConf("NowData", "LastUseTime"))
         End Using
+    End Sub
+
+    <Fact>
+    Sub SecondToTimeAndTimeToSecondInBothPrograms()
+        For Each f As Object In {New PCTimer.Form1, New PCTimerConfig.Form1}
+            Assert.Equal({1, 2, 5, -1}, {CInt(f.SecondToTime(3725, 0)), CInt(f.SecondToTime(3725, 1)), CInt(f.SecondToTime(3725, 2)), CInt(f.SecondToTime(3725, 4))})
+            Assert.Equal("01:02:05", CStr(f.SecondToTime(3725, 3)))
+            Assert.Equal("100:00:00", CStr(f.SecondToTime(360000, 3)))
+            Assert.Equal(7500, CInt(f.TimeToSecond(2, 5, 0)))
+            f.Dispose()
+        Next
+    End Sub
+
+    <Fact>
+    Sub TheFullAllowanceStampsTodayAndANewDayOrMonthRefills()
+        Using f = OpenTimer("StartCountUpM=1", "StartCountUpD=1")
+            Assert.Equal("02:00:00", f.sTimer.Text)
+            Assert.Equal({Now.Month, Now.Day}, {ReadConf("NowData", "StartCountUpM"), ReadConf("NowData", "StartCountUpD")})
+        End Using
+        For Each stamp In {(Now.Month, If(Now.Day = 1, 2, 1)), (If(Now.Month = 1, 2, 1), Now.Day)}
+            Using f = OpenTimer("LastUseTime=100", "StartCountUpM=" & stamp.Item1, "StartCountUpD=" & stamp.Item2)
+                Assert.Equal("02:00:00", f.sTimer.Text)
+                Assert.Equal(7200, ReadConf("NowData", "LastUseTime"))
+                Tick(f)
+                Assert.Equal("01:59:59", f.sTimer.Text)
+                Assert.Equal({Now.Month, Now.Day}, {ReadConf("NowData", "StartCountUpM"), ReadConf("NowData", "StartCountUpD")})
+            End Using
+        Next
+    End Sub
+
+    <Fact>
+    Sub ForbiddenHoursWithoutEndHourAtTheStartHourBetweenAndAtTheEndHour()
+        Dim h = Now.Hour, m = Now.Minute
+        ' Start hour and minute, end hour and minute, and whether now is forbidden. Cases that
+        ' would need an hour or minute out of range at this time of day are left out.
+        Dim cases = {(h - 1, 0, -1, 0, True), (h + 1, 0, -1, 0, False), (h, m, -1, 0, True),
+                     (h, m, h + 1, 0, True), (h, m + 1, h + 1, 0, False), (h - 1, 0, h + 1, 0, True),
+                     (h - 1, 0, h, m + 1, True), (h - 1, 0, h, m, False)}
+        For Each c In cases.Where(Function(x) x.Item1 >= 0 And x.Item1 < 24 And x.Item2 < 60 And x.Item3 < 24 And x.Item4 < 60)
+            Using f = OpenTimer("LastUseTime=1000", "[CanUseTime]", "CanUseHs=" & c.Item1, "CanUseMs=" & c.Item2, "CanUseHe=" & c.Item3, "CanUseMe=" & c.Item4)
+                Tick(f)
+                Assert.Equal(c.Item5, f.TaskIcon.BalloonTipIcon = ToolTipIcon.Error)
+            End Using
+        Next
     End Sub
 
 End Class
