@@ -170,13 +170,16 @@ Public Class TimerTests
 
     <Fact>
     Sub ForbiddenHoursWithoutEndHourAtTheStartHourBetweenAndAtTheEndHour()
-        Dim h = Now.Hour, m = Now.Minute
-        ' Start hour and minute, end hour and minute, and whether now is forbidden. Cases that
-        ' would need an hour or minute out of range at this time of day are left out.
-        Dim cases = {(h - 1, 0, -1, 0, True), (h + 1, 0, -1, 0, False), (h, m, -1, 0, True),
+        For i = 0 To 7
+            ' Each case is worked out and run within one minute.
+            If Now.Second > 57 Then Threading.Thread.Sleep(3000)
+            Dim h = Now.Hour, m = Now.Minute
+            ' Start hour and minute, end hour and minute, and whether now is forbidden. A case that
+            ' needs an hour or minute out of range at this time of day is left out.
+            Dim c = {(h - 1, 0, -1, 0, True), (h + 1, 0, -1, 0, False), (h, m, -1, 0, True),
                      (h, m, h + 1, 0, True), (h, m + 1, h + 1, 0, False), (h - 1, 0, h + 1, 0, True),
-                     (h - 1, 0, h, m + 1, True), (h - 1, 0, h, m, False)}
-        For Each c In cases.Where(Function(x) x.Item1 >= 0 And x.Item1 < 24 And x.Item2 < 60 And x.Item3 < 24 And x.Item4 < 60)
+                     (h - 1, 0, h, m + 1, True), (h - 1, 0, h, m, False)}(i)
+            If c.Item1 < 0 Or c.Item1 > 23 Or c.Item2 > 59 Or c.Item3 > 23 Or c.Item4 > 59 Then Continue For
             Using f = OpenTimer("LastUseTime=1000", "[CanUseTime]", "CanUseHs=" & c.Item1, "CanUseMs=" & c.Item2, "CanUseHe=" & c.Item3, "CanUseMe=" & c.Item4)
                 Tick(f)
                 Assert.Equal(c.Item5, f.TaskIcon.BalloonTipIcon = ToolTipIcon.Error)
