@@ -185,6 +185,8 @@ Public Class ConfigTests
                 f.UseTimeM.Value = c.Item2
                 Invoke(f, "NextTabB_Click", Nothing, EventArgs.Empty)
                 Assert.Equal(c.Item3, f.MainTabs.SelectedIndex)
+                ' The page shown is the one selected: the time fields stay on screen only when refused.
+                Assert.Equal(c.Item3 = 1, f.UseTimeH.Visible)
                 Assert.Equal(c.Item3 = 1, f.ErrorAlert.GetError(f.LabelErr) <> "")
             Next
         End Using

@@ -379,11 +379,13 @@ Public Class Form1
     Private Sub MainTabs_Selecting(sender As Object, e As TabControlCancelEventArgs) Handles MainTabs.Selecting
         If NowTabIndex = 1 Then
             ' The daily time must be more than 5 minutes: 0h5m is rejected and 0h6m passes. On
-            ' failure the user is put back on the time page.
+            ' failure the move is cancelled, so the user stays on the time page and NowTabIndex keeps it.
             If UseTimeH.Value = 0 And UseTimeM.Value <= 5 Then
                 System.Media.SystemSounds.Exclamation.Play()
                 ErrorAlert.SetError(LabelErr, "最低でも６分以上の時間を指定してください。")
                 MainTabs.SelectedIndex = NowTabIndex
+                e.Cancel = True
+                Exit Sub
             Else
                 ErrorAlert.Clear()
             End If
