@@ -4,7 +4,7 @@
 # "./build.sh test" then runs the tests under Xvfb.
 set -e
 cd "$(dirname "$0")"
-packages="mono-complete xvfb xauth xdotool fp-utils"
+packages="mono-complete xvfb xauth xdotool trayer fonts-ipafont-gothic fp-utils"
 dpkg -s $packages > /dev/null 2>&1 || { apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $packages; }
 dotnet build tests/Tests.vbproj
 [ -f /.PCTimerSystem/system.conf ] || { mkdir -p /.PCTimerSystem && cp system.conf /.PCTimerSystem/; }

@@ -49,7 +49,7 @@ Public MustInherit Class ConfTest
     ''' </summary>
     Private Const FindWindow As String = "find() { for i in $(seq 150); do w=$(xdotool search --onlyvisible --name ""^$1\$"" 2>/dev/null | head -1); [ -n ""$w"" ] && return; sleep 0.2; done; return 1; }" & vbLf
 
-    Private Function RunScript(ByVal script As String) As Process
+    Protected Function RunScript(ByVal script As String) As Process
         Dim sh = Process.Start(New ProcessStartInfo("sh") With {.UseShellExecute = False, .RedirectStandardInput = True})
         sh.StandardInput.Write(FindWindow & script & vbLf)
         sh.StandardInput.Close()

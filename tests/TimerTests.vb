@@ -92,12 +92,19 @@ Public Class TimerTests
 
     <Fact>
     Sub T8_TrayClickAndMenu()
+        WriteConf("[TimerMain]", "UseSecond=7200", "[User]", "TimerUsers=root+")
+        ' A tray on the test's display, where the icon sits at (1010, 749) and its menu opens above.
+        Dim tray = RunScript("exec trayer --edge bottom --align right --widthtype pixel --width 120 --height 32")
+        Assert.True(WindowOpens("panel"))
+        Dim timer = StartTimer()
+        ' A left click hides the window and a second one shows it; the menu's バージョン情報 opens the version dialog.
+        Assert.True(Clicked(RunScript("find Form1 && xdotool mousemove 1010 749 click 1 && sleep 1 && ! xdotool search --onlyvisible --name '^Form1$' && " &
+                                      "xdotool click 1 && find Form1 && xdotool click 3 && sleep 1 && xdotool mousemove 874 740 click 1 && find OK")))
+        Assert.True(Clicked(Answer("OK")))
+        Assert.False(timer.HasExited)
+        ' The tray goes first: under Mono, a test process whose own icon has sat in it never ends.
+        tray.Kill()
         Using f = OpenTimer("LastUseTime=1000")
-            Dim left As New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)
-            Invoke(f, "NotifyIcon_Click", f.TaskIcon, left)
-            Assert.False(f.Visible)
-            Invoke(f, "NotifyIcon_Click", f.TaskIcon, left)
-            Assert.True(f.Visible)
             Invoke(f, "UnrockItem_Click", Nothing, EventArgs.Empty)
             Invoke(f, "VerInfo_Click", Nothing, EventArgs.Empty)
             Assert.Single(Application.OpenForms.OfType(Of PCTimer.HelpDialog)).Close()

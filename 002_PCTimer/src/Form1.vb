@@ -315,7 +315,7 @@ Public Class Form1
         Hide()
     End Sub
 
-    Private Sub NotifyIcon_Click(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TaskIcon.Click
+    Private Sub NotifyIcon_Click(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TaskIcon.MouseClick
         If e.Button = Windows.Forms.MouseButtons.Left Then
             If Me.Visible = False Then
                 Show()
