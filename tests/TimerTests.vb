@@ -98,8 +98,12 @@ Public Class TimerTests
         Assert.True(WindowOpens("panel"))
         Dim timer = StartTimer()
         ' A left click hides the window and a second one shows it; the menu's バージョン情報 opens the version dialog.
-        Assert.True(Clicked(RunScript("find Form1 && xdotool mousemove 1010 749 click 1 && sleep 1 && ! xdotool search --onlyvisible --name '^Form1$' && " &
-                                      "xdotool click 1 && find Form1 && xdotool click 3 && sleep 1 && xdotool mousemove 874 740 click 1 && find OK")))
+        ' Each step waits up to 30 seconds for the change before it goes on; a second click within Mono's
+        ' double-click time (500 ms) of the first would be a double click.
+        Assert.True(Clicked(RunScript("until30() { for i in $(seq 150); do eval ""$1"" && return; sleep 0.2; done; return 1; }; " &
+                                      "find Form1 && xdotool mousemove 1010 749 click 1 && until30 '[ -z ""$(xdotool search --onlyvisible --name ^Form1$ 2>/dev/null)"" ]' && sleep 1 && " &
+                                      "xdotool click 1 && find Form1 && xdotool click 3 && " &
+                                      "until30 'xdotool search --onlyvisible --name . getwindowname %@ 2>/dev/null | grep -qF タスクトレイメニュー' && xdotool mousemove 874 740 click 1 && find OK")))
         Assert.True(Clicked(Answer("OK")))
         Assert.False(timer.HasExited)
         ' The tray goes first: under Mono, a test process whose own icon has sat in it never ends.
