@@ -180,8 +180,8 @@ Public Class TimerTests
     End Sub
 
     <Fact>
-    Sub ForbiddenHoursWithoutEndHourAtTheStartHourBetweenAndAtTheEndHour()
-        For i = 0 To 7
+    Sub ForbiddenHoursWithoutEndHourAtTheStartHourBetweenAtTheEndHourAndOverMidnight()
+        For i = 0 To 11
             ' Each case is worked out and run within one minute.
             If Now.Second > 57 Then Threading.Thread.Sleep(3000)
             Dim h = Now.Hour, m = Now.Minute
@@ -189,8 +189,9 @@ Public Class TimerTests
             ' needs an hour or minute out of range at this time of day is left out.
             Dim c = {(h - 1, 0, -1, 0, True), (h + 1, 0, -1, 0, False), (h, m, -1, 0, True),
                      (h, m, h + 1, 0, True), (h, m + 1, h + 1, 0, False), (h - 1, 0, h + 1, 0, True),
-                     (h - 1, 0, h, m + 1, True), (h - 1, 0, h, m, False)}(i)
-            If c.Item1 < 0 Or c.Item1 > 23 Or c.Item2 > 59 Or c.Item3 > 23 Or c.Item4 > 59 Then Continue For
+                     (h - 1, 0, h, m + 1, True), (h - 1, 0, h, m, False), (h, m + 1, h, m + 2, False),
+                     (h - 1, 0, h - 2, 0, True), (h + 2, 0, h + 1, 0, True), (h, m, h - 1, 0, True)}(i)
+            If c.Item1 < 0 Or c.Item1 > 23 Or c.Item2 > 59 Or c.Item3 < -1 Or c.Item3 > 23 Or c.Item4 > 59 Then Continue For
             Using f = OpenTimer("LastUseTime=1000", "[CanUseTime]", "CanUseHs=" & c.Item1, "CanUseMs=" & c.Item2, "CanUseHe=" & c.Item3, "CanUseMe=" & c.Item4)
                 Tick(f)
                 Assert.Equal(c.Item5, f.TaskIcon.BalloonTipIcon = ToolTipIcon.Error)

@@ -153,7 +153,9 @@ Public Class Form1
     Private Sub ExitMain(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         If e.CloseReason = CloseReason.TaskManagerClosing Then
             e.Cancel = True
-            WritePrivateProfileString("NowData", "LastUseTime", UseSecond, ConfPath)
+            If ZoneCount = False Then
+                WritePrivateProfileString("NowData", "LastUseTime", UseSecond, ConfPath)
+            End If
             MsgBox("本ソフトを終了する場合は、タスクトレイアイコンを右クリックし、[解除]を押して下さい。", MsgBoxStyle.Information, "PCTimer : 情報")
         ElseIf e.CloseReason = CloseReason.UserClosing Then
             e.Cancel = True
@@ -234,9 +236,10 @@ Public Class Form1
             TopMost = True
         End If
         ' When ExitH is -1, everything from StartH:StartM to the end of the day is forbidden.
-        ' Otherwise three tests cover the window. The first covers the hours strictly between. The
-        ' second covers the start hour from StartM on. The third covers the exit hour before
-        ' ExitM.
+        ' Otherwise three tests cover the window, which runs over midnight when its start is later
+        ' than its end. The first covers the hours strictly between. The second covers the start
+        ' hour from StartM on. The third covers the exit hour before ExitM, and from StartM on when
+        ' the window starts and ends in that hour.
         If CanUse.StartH <> -1 Then
             If CanUse.StartM < 0 Then CanUse.StartM = 0
             If CanUse.ExitM < 0 Then CanUse.ExitM = 0
@@ -250,15 +253,16 @@ Public Class Form1
                     ZoneCount = True
                 End If
             Else
-                If CanUse.StartH < Now.Hour And CanUse.ExitH > Now.Hour Then
+                Dim OverMidnight As Boolean = CanUse.StartH * 60 + CanUse.StartM > CanUse.ExitH * 60 + CanUse.ExitM
+                If CanUse.StartH < Now.Hour And CanUse.ExitH > Now.Hour Or OverMidnight And (CanUse.StartH < Now.Hour Or CanUse.ExitH > Now.Hour) Then
                     TaskIcon.BalloonTipText = CanUse.StartH & "時" & CanUse.StartM & "分から" & CanUse.ExitH & "時" & CanUse.ExitM & "分の間"
                     ZoneCount = True
                 End If
-                If CanUse.StartH = Now.Hour And Now.Hour < CanUse.ExitH And CanUse.StartM <= Now.Minute Then
+                If CanUse.StartH = Now.Hour And (Now.Hour < CanUse.ExitH Or OverMidnight) And CanUse.StartM <= Now.Minute Then
                     TaskIcon.BalloonTipText = CanUse.StartH & "時" & CanUse.StartM & "分から" & CanUse.ExitH & "時" & CanUse.ExitM & "分の間"
                     ZoneCount = True
                 End If
-                If CanUse.ExitH = Now.Hour And CanUse.ExitM > Now.Minute Then
+                If CanUse.ExitH = Now.Hour And CanUse.ExitM > Now.Minute And (CanUse.StartH < Now.Hour Or CanUse.StartM <= Now.Minute Or OverMidnight) Then
                     TaskIcon.BalloonTipText = CanUse.StartH & "時" & CanUse.StartM & "分から" & CanUse.ExitH & "時" & CanUse.ExitM & "分の間"
                     ZoneCount = True
                 End If
