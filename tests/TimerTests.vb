@@ -109,7 +109,7 @@ Public Class TimerTests
         ' The tray goes first: under Mono, a test process whose own icon has sat in it never ends.
         tray.Kill()
         Using f = OpenTimer("LastUseTime=1000")
-            Invoke(f, "UnrockItem_Click", Nothing, EventArgs.Empty)
+            Invoke(f, "HelpItem_Click", Nothing, EventArgs.Empty)
             Invoke(f, "VerInfo_Click", Nothing, EventArgs.Empty)
             Assert.Single(Application.OpenForms.OfType(Of PCTimer.HelpDialog)).Close()
             Assert.Single(Application.OpenForms.OfType(Of PCTimer.InfoDialog)).Close()

@@ -29,7 +29,7 @@ Partial Class Form1
         Me.TimerM = New System.Windows.Forms.Timer(Me.components)
         Me.TaskIcon = New System.Windows.Forms.NotifyIcon(Me.components)
         Me.IconMenu = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.TestToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.HelpItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.UnRock = New System.Windows.Forms.ToolStripMenuItem()
         Me.stopB = New System.Windows.Forms.ToolStripMenuItem()
         Me.UnlockB = New System.Windows.Forms.ToolStripMenuItem()
@@ -79,17 +79,17 @@ Partial Class Form1
         'IconMenu
         '
         Me.IconMenu.ImageScalingSize = New System.Drawing.Size(20, 20)
-        Me.IconMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TestToolStripMenuItem, Me.UnRock, Me.ToolStripSeparator1, Me.VerInfo})
+        Me.IconMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.HelpItem, Me.UnRock, Me.ToolStripSeparator1, Me.VerInfo})
         Me.IconMenu.Name = "IconMenu"
         Me.IconMenu.Size = New System.Drawing.Size(183, 116)
         Me.IconMenu.Text = "タスクトレイメニュー"
         '
-        'TestToolStripMenuItem
+        'HelpItem
         '
-        Me.TestToolStripMenuItem.Image = My.Resources.Resources.Help
-        Me.TestToolStripMenuItem.Name = "TestToolStripMenuItem"
-        Me.TestToolStripMenuItem.Size = New System.Drawing.Size(182, 26)
-        Me.TestToolStripMenuItem.Text = "ヘルプ(&H)"
+        Me.HelpItem.Image = My.Resources.Resources.Help
+        Me.HelpItem.Name = "HelpItem"
+        Me.HelpItem.Size = New System.Drawing.Size(182, 26)
+        Me.HelpItem.Text = "ヘルプ(&H)"
         '
         'UnRock
         '
@@ -165,7 +165,7 @@ End Sub
     Friend WithEvents TimerM As System.Windows.Forms.Timer
     Friend WithEvents TaskIcon As System.Windows.Forms.NotifyIcon
     Friend WithEvents IconMenu As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents TestToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents UnRock As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents VerInfo As System.Windows.Forms.ToolStripMenuItem

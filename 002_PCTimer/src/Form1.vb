@@ -69,24 +69,24 @@ Public Class Form1
             Environment.Exit(1)
         End If
         Dim UserList As String
-        Dim UserLength As Integer
+        Dim NameStart As Integer
         ' A 255-character buffer, so a longer user list is cut short.
         UserList = New String(" ", 255)
         GetPrivateProfileString("User", "TimerUsers", Nothing, UserList, UserList.Length, ConfPath)
-        UserLength = 1
+        NameStart = 1
         Dim Found As Boolean = False
         Do
             ' Every name must end with "+". For "userA+userB+", the first pass compares "userA"
             ' (InStr gives 6, so Mid takes 5 characters), then moves to 7 and compares "userB". A
             ' trailing name without "+", or an empty entry such as "++", ends the search.
-            If InStr(UserLength, UserList, "+") - UserLength < 1 Then
+            If InStr(NameStart, UserList, "+") - NameStart < 1 Then
                 Exit Do
             End If
-            If Mid(UserList, UserLength, InStr(UserLength, UserList, "+") - UserLength) = Environment.UserName Then
+            If Mid(UserList, NameStart, InStr(NameStart, UserList, "+") - NameStart) = Environment.UserName Then
                 Found = True
                 Exit Do
             End If
-            UserLength = InStr(UserLength, UserList, "+") + 1
+            NameStart = InStr(NameStart, UserList, "+") + 1
         Loop While True
         If Found = False Then Environment.Exit(0)
         WritePrivateProfileString("NowData", "NowProcessID", Process.GetCurrentProcess.Id, ConfPath)
@@ -302,14 +302,14 @@ Public Class Form1
         If EndType.Type = 2 Then si.Arguments = "/hybrid /f /t 0"
         If EndType.Type = 3 Then si.Arguments = "/h"
         si.WindowStyle = ProcessWindowStyle.Minimized
-        Dim CapacityLow As Integer = 0
+        Dim SleepCount As Integer = 0
         ' This loop never returns. It reissues shutdown.exe every 6000 iterations, which is at
         ' least six seconds since each Sleep(1) lasts a millisecond or more.
         Do While True
-            If CapacityLow = 0 Then Process.Start(si)
-            CapacityLow = CapacityLow + 1
-            If CapacityLow = 6000 Then
-                CapacityLow = 0
+            If SleepCount = 0 Then Process.Start(si)
+            SleepCount = SleepCount + 1
+            If SleepCount = 6000 Then
+                SleepCount = 0
             End If
             Thread.Sleep(1)
         Loop
@@ -319,7 +319,7 @@ Public Class Form1
         Hide()
     End Sub
 
-    Private Sub NotifyIcon_Click(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TaskIcon.MouseClick
+    Private Sub TaskIcon_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TaskIcon.MouseClick
         If e.Button = Windows.Forms.MouseButtons.Left Then
             If Me.Visible = False Then
                 Show()
@@ -334,7 +334,7 @@ Public Class Form1
         Call InfoDialog.Show(Me)
     End Sub
 
-    Private Sub UnrockItem_Click(sender As Object, e As EventArgs) Handles TestToolStripMenuItem.Click
+    Private Sub HelpItem_Click(sender As Object, e As EventArgs) Handles HelpItem.Click
         Call HelpView()
     End Sub
 
