@@ -55,7 +55,7 @@ Public Class Form1
 
 
         Dim CmdLine() As String = Environment.GetCommandLineArgs
-        Dim key2 As RegistryKey
+        Dim key As RegistryKey
         If CmdLine.Length > 1 Then
 
             ' "/exit" only stops the running timer. The startup entry stays, so it starts again at
@@ -68,9 +68,9 @@ Public Class Form1
                         ' The PID comes from NowData. The name check keeps a stale ID that now
                         ' belongs to another process from being killed. ArgumentException means no
                         ' process has that ID.
-                        Dim tp = Process.GetProcessById(GetPrivateProfileInt("NowData", "NowProcessID", 0, ConfPath))
-                        If String.Equals(tp.ProcessName, "PCTimer", StringComparison.OrdinalIgnoreCase) Then tp.Kill()
-                        tp.Dispose()
+                        Dim TimerProcess = Process.GetProcessById(GetPrivateProfileInt("NowData", "NowProcessID", 0, ConfPath))
+                        If String.Equals(TimerProcess.ProcessName, "PCTimer", StringComparison.OrdinalIgnoreCase) Then TimerProcess.Kill()
+                        TimerProcess.Dispose()
                         Environment.Exit(0)
                     Catch ex As System.ArgumentException
                         Environment.Exit(1)
@@ -85,15 +85,15 @@ Public Class Form1
             End If
         End If
 
-        key2 = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
-        If key2 Is Nothing Then : NowPCTimer = False
+        key = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
+        If key Is Nothing Then : NowPCTimer = False
         Else
-            If key2.GetValue("PCTimerStartUp", Nothing) = Nothing Then
+            If key.GetValue("PCTimerStartUp", Nothing) = Nothing Then
                 NowPCTimer = False
             Else
                 NowPCTimer = True
             End If
-            key2.Close()
+            key.Close()
         End If
         UnEnterB.Enabled = NowPCTimer
         If NowPCTimer Then
@@ -154,14 +154,14 @@ Public Class Form1
 
         ' Position codes: 0 top-left, 1 top-right, 2 bottom-left, 3 bottom-right. The default is
         ' 3. ConfigSave must use the same mapping, and any other value leaves the box blank.
-        Dim tmp = GetPrivateProfileInt("TimerMain", "Pos", 3, ConfPath)
-        If tmp = 0 Then : PosCBox.Text = "左上"
+        Dim Pos = GetPrivateProfileInt("TimerMain", "Pos", 3, ConfPath)
+        If Pos = 0 Then : PosCBox.Text = "左上"
         End If
-        If tmp = 1 Then : PosCBox.Text = "右上"
+        If Pos = 1 Then : PosCBox.Text = "右上"
         End If
-        If tmp = 2 Then : PosCBox.Text = "左下"
+        If Pos = 2 Then : PosCBox.Text = "左下"
         End If
-        If tmp = 3 Then : PosCBox.Text = "右下"
+        If Pos = 3 Then : PosCBox.Text = "右下"
         End If
 
         ' End codes: 0 shutdown, 1 logoff, 2 shutdown with fast startup, 3 hibernate. The default
@@ -188,8 +188,8 @@ Public Class Form1
         End If
 
         ' The WMI locator is created late-bound from its ProgID and cast to SWbemLocator.
-        Dim tika = CType(CreateObject("WbemScripting.SWbemLocator"), WbemScripting.SWbemLocator)
-        Dim cimv2 As WbemScripting.SWbemServices = tika.ConnectServer(".")
+        Dim Locator = CType(CreateObject("WbemScripting.SWbemLocator"), WbemScripting.SWbemLocator)
+        Dim cimv2 As WbemScripting.SWbemServices = Locator.ConnectServer(".")
         Dim Users = cimv2.ExecQuery("Select * From Win32_UserAccount")
         Dim User As Object
         For Each User In Users
@@ -200,23 +200,23 @@ Public Class Form1
 
         Users = Nothing
         User = Nothing
-        tika = Nothing
+        Locator = Nothing
         cimv2 = Nothing
 
         Dim i As Integer = 1
-        Dim Users2 As String = New String(" "c, 255)
+        Dim UserList As String = New String(" "c, 255)
         ' A nonzero return means at least one character was read into the 255-character buffer. A
         ' missing key leaves every box unchecked.
-        If GetPrivateProfileString("User", "TimerUsers", Nothing, Users2, Users2.Length, ConfPath) <> 0 Then
+        If GetPrivateProfileString("User", "TimerUsers", Nothing, UserList, UserList.Length, ConfPath) <> 0 Then
             Do
                 ' TimerUsers holds names each ended by "+", e.g. "ab+cd+". For that value: i=1
                 ' reads "ab" and moves to i=4, reads "cd" and moves to i=7. There InStr returns 0,
                 ' so 0-7 < 1 ends the loop. An empty name between two "+" also ends it.
-                If InStr(i, Users2, "+") - i < 1 Then Exit Do
-                For tmp2 = 0 To UserCLB.Items.Count - 1
-                    If Mid(Users2, i, InStr(i, Users2, "+") - i) = UserCLB.Items.Item(tmp2) Then UserCLB.SetItemChecked(tmp2, True)
+                If InStr(i, UserList, "+") - i < 1 Then Exit Do
+                For Index = 0 To UserCLB.Items.Count - 1
+                    If Mid(UserList, i, InStr(i, UserList, "+") - i) = UserCLB.Items.Item(Index) Then UserCLB.SetItemChecked(Index, True)
                 Next
-                i = InStr(i, Users2, "+") + 1
+                i = InStr(i, UserList, "+") + 1
             Loop
         End If
 
@@ -499,8 +499,8 @@ Public Class Form1
         ' UserCLB is sorted, so added accounts fall into alphabetical order among the others.
         If CanAllUser.Checked Then
             MsgBox("お使いのPCで無効に設定されているユーザーや、システムユーザーが含まれます。", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "PCTimer - 情報")
-            Dim tika = CType(CreateObject("WbemScripting.SWbemLocator"), WbemScripting.SWbemLocator)
-            Dim cimv2 As WbemScripting.SWbemServices = tika.ConnectServer(".")
+            Dim Locator = CType(CreateObject("WbemScripting.SWbemLocator"), WbemScripting.SWbemLocator)
+            Dim cimv2 As WbemScripting.SWbemServices = Locator.ConnectServer(".")
             Dim Users = cimv2.ExecQuery("Select * From Win32_UserAccount")
             For Each User In Users
                 If LCase(User.Name) = "defaultaccount" Or InStr(User.Name, "$") <> 0 Or LCase(User.Name) = "guest" Or LCase(User.Name) = "administrator" Then UserCLB.Items.Add(User.Name)
@@ -548,9 +548,9 @@ Public Class Form1
         Try
             ' The timer is stopped first, so removing the entry also ends the current session's
             ' limit. A PID with no running process is ignored.
-            Dim tp = Process.GetProcessById(GetPrivateProfileInt("NowData", "NowProcessID", 0, ConfPath))
-            If String.Equals(tp.ProcessName, "PCTimer", StringComparison.OrdinalIgnoreCase) Then tp.Kill()
-            tp.Dispose()
+            Dim TimerProcess = Process.GetProcessById(GetPrivateProfileInt("NowData", "NowProcessID", 0, ConfPath))
+            If String.Equals(TimerProcess.ProcessName, "PCTimer", StringComparison.OrdinalIgnoreCase) Then TimerProcess.Kill()
+            TimerProcess.Dispose()
         Catch ex As System.ArgumentException
         End Try
 
