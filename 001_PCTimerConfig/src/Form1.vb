@@ -287,10 +287,8 @@ Public Class Form1
         'Hours = 時
         'Minutes = 分
         'Seconds = 秒
-        Dim Result As Integer
         ' Example: 2, 5, 0 gives 7500.
-        Result = h * 3600 + m * 60 + s
-        Return Result
+        Return h * 3600 + m * 60 + s
     End Function
 
     ''' <summary>
@@ -301,30 +299,21 @@ Public Class Form1
         'ReturnType:0=時 1=分 2=秒 3=全ての情報をString (HH:MM:SS) 型で返す
 
         If ReturnType = 0 Then    '0の時
-            Dim gh As Integer
-            gh = Second \ 3600
-            Return gh
+            Return Second \ 3600
         End If
 
         If ReturnType = 1 Then    '1の時
-            Dim gm As Integer
             Dim gh As Integer
-            gm = 0
             gh = Second \ 3600
-            gm = (Second - gh * 3600) \ 60
-            Return gm
+            Return (Second - gh * 3600) \ 60
         End If
 
         If ReturnType = 2 Then    '2の時
-            Dim gs As Integer
             Dim gh As Integer
             Dim gm As Integer
-            gs = 0
-            gm = 0
             gh = Second \ 3600
             gm = (Second - gh * 3600) \ 60
-            gs = (Second - gh * 3600 - gm * 60)
-            Return gs
+            Return Second - gh * 3600 - gm * 60
         End If
 
         If ReturnType = 3 Then
